@@ -1,0 +1,113 @@
+Imports System.Net
+
+Public Class frmUpdater
+
+    Private WithEvents httpclient As System.Net.WebClient
+    Private VERSION_UPDATER As Integer = 4 ' aktuelle Updateversion - für jedes Updaten hochzählen! 
+
+    Private IZV As String = "http://www.updates.example/events/Updates/Version.txt"
+    Private CHANGELOG As String = "http://www.updates.example/events/Updates/ChangeLog.txt"
+
+    Private IZP As String = "http://www.updates.example/events/Updates/ZENMETOR.exe"
+
+    Private CLL As String = Application.StartupPath & "\ChangeLog.txt"
+    Private PZP As String = Application.StartupPath & "\ZENMETOR.exe"
+
+
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+
+        'ChangeLog.txt löschen
+        If IO.File.Exists(Application.StartupPath & "\" & "ChangeLog.txt") Then
+            Try
+                IO.File.Delete(Application.StartupPath & "\" & "ChangeLog.txt")
+            Catch ex As Exception
+                MsgBox("Kann ChangeLog.txt nicht löschen!")
+            End Try
+
+        End If
+
+        TSLabel1.Text = "Verbindung wird hergestellt"
+
+        Try
+            httpclient = New System.Net.WebClient()
+            Dim http_grep As String = IZP
+            Application.DoEvents()
+            TSLabel1.Text = "Download gestartet"
+            httpclient.DownloadFile(New Uri(http_grep), PZP)
+            Application.DoEvents()
+
+        Catch ex As Exception
+            MsgBox("Es ist folgender ZENMETOR Fehler aufgetreten:" & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "Es ist ein Fehler aufgetreten!")
+            End
+        End Try
+
+        TSLabel1.Text = "Download abgeschlossen"
+
+        Dim NStart As MsgBoxResult = MsgBox("Update wurde heruntergeladen! Soll ZENMETOR Auswertung gestartet werden?", MsgBoxStyle.YesNo)
+
+        If NStart = vbYes Then
+            Process.Start(Application.StartupPath & "\" & "ZENMETOR.exe")
+        End If
+
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+
+        Dim NStop As MsgBoxResult = MsgBox("Update wird nicht durchgeführt! Soll ZENMETOR Auswertung gestartet werden?", MsgBoxStyle.YesNo)
+
+        If NStop = vbYes Then
+            Process.Start(Application.StartupPath & "\" & "ZENMETOR.exe")
+            End
+        Else
+            End
+        End If
+
+    End Sub
+
+    Private Sub frmUpdater_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+
+    End Sub
+
+    Private Sub frmUpdater_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        Me.Text = Me.Text & VERSION_UPDATER & ")"
+
+        Dim versionUpdaterTXT As New IO.StreamWriter(Application.StartupPath & "\" & "VersionUpdater.txt", False)
+
+        versionUpdaterTXT.WriteLine(VERSION_UPDATER)
+        versionUpdaterTXT.Close()
+
+        Try
+            httpclient = New System.Net.WebClient()
+            Dim http_grep_CL As String = CHANGELOG
+            Application.DoEvents()
+            TSLabel1.Text = "Download ChangeLog gestartet"
+            httpclient.DownloadFile(New Uri(http_grep_CL), CLL)
+            Application.DoEvents()
+
+        Catch ex As Exception
+            MsgBox("Es ist folgender CLC Fehler aufgetreten:" & vbCrLf & ex.ToString, MsgBoxStyle.Critical, "Es ist ein Fehler aufgetreten!")
+        End Try
+
+
+        Try
+            Dim Pfad As String = Application.StartupPath & "\ChangeLog.txt"
+            Dim f As New IO.FileStream(Pfad, IO.FileMode.Open)
+            Dim S As New IO.StreamReader(f)
+            Me.txtChangeLog.Text = S.ReadToEnd
+            S.Close()
+        Catch ex As Exception
+            MsgBox(ex.ToString, , "Kann ChangeLog nicht lesen")
+        End Try
+
+    End Sub
+
+    Private Sub httpclient_DownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs) Handles httpclient.DownloadProgressChanged
+
+        Me.Text = e.ProgressPercentage & " %"
+        Me.ProgressBar1.Value = e.ProgressPercentage
+
+        Me.Label1.Text = (e.BytesReceived / 1024).ToString("0.##") & " KB von " & (e.TotalBytesToReceive / 1024).ToString("0.##") & " KB geladen"
+
+    End Sub
+End Class
