@@ -30,7 +30,7 @@ Partial Public Class frmAssettoMain
         End If
     End Sub
 
-    Private Sub btDifferenz_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btDifferenz_Click(sender As System.Object, e As System.EventArgs) Handles btDifferenz.Click
         Cursor = Cursors.WaitCursor
         BERECHNE_DIE_ABSTÄNDE()
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimebrutto asc")
@@ -150,7 +150,7 @@ Partial Public Class frmAssettoMain
         Return Replace(Convert.ToString(value), "'", "''")
     End Function
 
-    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
         BERECHNE_DURCHSCHNITT()
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimecalc asc")
     End Sub
@@ -424,7 +424,7 @@ Partial Public Class frmAssettoMain
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimebrutto asc")
     End Sub
 
-    Private Sub Button8_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
         Cursor = Cursors.WaitCursor
         GET_LAST_LAP_WINNER()
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimebrutto asc")

@@ -64,7 +64,7 @@ Partial Public Class frmAssettoMain
 
     End Sub
 
-    Private Sub Button9_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button9_Click(sender As System.Object, e As System.EventArgs) Handles Button9.Click
 
         Cursor = Cursors.WaitCursor
 
@@ -79,7 +79,7 @@ Partial Public Class frmAssettoMain
 
     End Sub
 
-    Private Sub Button7_Click_1(sender As System.Object, e As System.EventArgs)
+    Private Sub Button7_Click_1(sender As System.Object, e As System.EventArgs) Handles Button7.Click
 
         Cursor = Cursors.WaitCursor
 
@@ -90,7 +90,7 @@ Partial Public Class frmAssettoMain
 
     End Sub
 
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
 
         Cursor = Cursors.WaitCursor
 
@@ -380,7 +380,20 @@ Partial Public Class frmAssettoMain
 
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
+    ''' <summary>
+    ''' Packs the kept copy of the log (logfiles\<datum>.txt) into html\<NAME>.7z with the 7-Zip
+    ''' command-line program.
+    ''' </summary>
+    Private Sub ZIP_LOGFILE(ByVal NAME As String)
+        READ_SQL("select min(datum) as ergebnis from racelog")
+        Dim ZIEL As String = (EXEPFAD & "\html\" & NAME & ".7z").Replace("\"c, IO.Path.DirectorySeparatorChar)
+        Dim QUELLE As String = (EXEPFAD & "\logfiles\" & ERGEBNIS & ".txt").Replace("\"c, IO.Path.DirectorySeparatorChar)
+        If IO.File.Exists(ZIEL) Then IO.File.Delete(ZIEL)
+        Dim ZIP As Process = Process.Start(New ProcessStartInfo("7z", "a -t7z """ & ZIEL & """ """ & QUELLE & """") With {.UseShellExecute = False})
+        ZIP.WaitForExit()
+    End Sub
+
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
 
 
         READ_SQL("select min(racetimesec) as ergebnis from result where laps = " & MAXRACELAPS)
@@ -447,13 +460,13 @@ Partial Public Class frmAssettoMain
 
     End Sub
 
-    Private Sub Button10_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button10_Click(sender As System.Object, e As System.EventArgs) Handles Button10.Click
 
         WRITE_HEADER_TO_GRID()
 
     End Sub
 
-    Private Sub Button11_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
 
         WRITE_DATA_TO_GRID()
 

@@ -472,7 +472,7 @@ Partial Public Class frmAssettoMain
 #End Region
 
 #Region "BUTTON: DRAW_POSITIONS"
-    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
 
         OVERTAKES()
 

@@ -381,7 +381,7 @@ Partial Public Class frmAssettoMain
 
     End Sub
 
-    Private Sub btResult_Click(sender As Object, e As EventArgs)
+    Private Sub btResult_Click(sender As Object, e As EventArgs) Handles btResult.Click
         Me.Cursor = Cursors.WaitCursor
         GET_DRIVER_RESULTS()
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimebrutto asc")

@@ -274,7 +274,7 @@ Partial Public Class frmAssettoMain
 
     End Sub
 
-    Private Sub btCalculatePos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btCalculatePos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCalculatePos.Click
         Cursor = Cursors.WaitCursor
         ' '99:99.999' sorts after any real time as text, so drivers without a qualifying lap rank
         ' last.
@@ -372,7 +372,7 @@ Partial Public Class frmAssettoMain
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimebrutto asc")
 
     End Sub
-    Private Sub btReadFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btReadFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReadFile.Click
 
         TSLmaxlaps.Text = 0
         idQualy = 0

@@ -333,7 +333,7 @@ Partial Public Class frmAssettoMain
         cnSQL.Close()
     End Sub
 
-    Private Sub btGroup_Click(sender As Object, e As EventArgs)
+    Private Sub btGroup_Click(sender As Object, e As EventArgs) Handles btGroup.Click
 
         Cursor = Cursors.WaitCursor
         GET_SERVER_VALUES()

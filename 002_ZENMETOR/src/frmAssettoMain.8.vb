@@ -241,11 +241,4 @@ Partial Public Class frmAssettoMain
         streamwriter.Close()
     End Sub
 
-    ''' <summary>
-    ''' Convert.ToString turns Nothing and DBNull into an empty string, so empty cells encode to "".
-    ''' </summary>
-    Private Function HtmlText(value As Object) As String
-        Return System.Net.WebUtility.HtmlEncode(Convert.ToString(value))
-    End Function
-
 End Class

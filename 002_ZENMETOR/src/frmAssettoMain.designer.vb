@@ -94,7 +94,7 @@ Partial Class frmAssettoMain
         Me.WEB = New System.Windows.Forms.TextBox()
         Me.WEB2 = New System.Windows.Forms.RichTextBox()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.rbDRAVEVIO = New System.Windows.Forms.RadioButton()
+        Me.rbABB = New System.Windows.Forms.RadioButton()
         Me.rbZENMETOR = New System.Windows.Forms.RadioButton()
         Me.txtStreckenlänge = New System.Windows.Forms.TextBox()
         Me.GroupBox4 = New System.Windows.Forms.GroupBox()
@@ -743,7 +743,7 @@ Partial Class frmAssettoMain
         Me.TabPage3.Controls.Add(Me.WEB)
         Me.TabPage3.Controls.Add(Me.WEB2)
         Me.TabPage3.Controls.Add(Me.Label1)
-        Me.TabPage3.Controls.Add(Me.rbDRAVEVIO)
+        Me.TabPage3.Controls.Add(Me.rbABB)
         Me.TabPage3.Controls.Add(Me.rbZENMETOR)
         Me.TabPage3.Controls.Add(Me.txtStreckenlänge)
         Me.TabPage3.Controls.Add(Me.GroupBox4)
@@ -972,15 +972,15 @@ Partial Class frmAssettoMain
         Me.Label1.Text = "Streckenlängelänge in m (optional)"
         Me.Label1.Visible = False
         '
-        'rbDRAVEVIO
+        'rbABB
         '
-        Me.rbDRAVEVIO.AutoSize = True
-        Me.rbDRAVEVIO.Image = My.Resources.Resources._DRAVEVIO
-        Me.rbDRAVEVIO.Location = New System.Drawing.Point(219, 211)
-        Me.rbDRAVEVIO.Name = "rbDRAVEVIO"
-        Me.rbDRAVEVIO.Size = New System.Drawing.Size(190, 87)
-        Me.rbDRAVEVIO.TabIndex = 41
-        Me.rbDRAVEVIO.UseVisualStyleBackColor = True
+        Me.rbABB.AutoSize = True
+        Me.rbABB.Image = My.Resources.Resources._DRAVEVIO
+        Me.rbABB.Location = New System.Drawing.Point(219, 211)
+        Me.rbABB.Name = "rbABB"
+        Me.rbABB.Size = New System.Drawing.Size(190, 87)
+        Me.rbABB.TabIndex = 41
+        Me.rbABB.UseVisualStyleBackColor = True
         '
         'rbZENMETOR
         '
