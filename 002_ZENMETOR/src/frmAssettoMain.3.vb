@@ -80,9 +80,7 @@ Partial Public Class frmAssettoMain
 
 
 
-        ' Date parts are joined without padding. 15 November 2014 gives "20141115", but 5 November
-        ' gives "2014115".
-        txtdatumvon.Text = Now.Year & Now.Month & Now.Day
+        txtdatumvon.Text = Now.ToString("yyyyMMdd")
         txtdatumbis.Text = txtdatumvon.Text
         Me.Cursor = Cursors.Arrow
     End Sub

@@ -110,7 +110,7 @@ Partial Public Class frmAssettoMain
                         READ_SQL("select zeit as ergebnis from racelog where driver = '" & SqlText(DRIVER) & "' and lapnumber = " & i)
                         Dim FIRST_LAP As String = ERGEBNIS
                         ' The rebuilt lap time is the clock gap between laps i and i+2 minus the
-                        ' stored laptimesec of lap i. Hours are dropped, so only minutes and
+                        ' stored laptimesec of lap i+2. Hours are dropped, so only minutes and
                         ' seconds count. Example: lap i logged at 20:01:30 and lap i+2 at 20:04:40
                         ' gives 190 s; minus 95 s gives 95 s.
                         Dim ErstDatum As DateTime = Convert.ToDateTime(SECOND_LAP)
@@ -121,7 +121,7 @@ Partial Public Class frmAssettoMain
                             MessageBox.Show(ErstZeit.TotalSeconds & " - " & ZweiteZeit.TotalSeconds & " = " & (ErstZeit.TotalSeconds - ZweiteZeit.TotalSeconds))
                         End If
                         Dim LAPVERRECHNET As Double = ErstZeit.TotalSeconds - ZweiteZeit.TotalSeconds
-                        READ_SQL("select laptimesec as ergebnis from racelog where driver = '" & SqlText(DRIVER) & "' and lapnumber = " & i)
+                        READ_SQL("select laptimesec as ergebnis from racelog where driver = '" & SqlText(DRIVER) & "' and lapnumber = " & i + 2)
                         ' laptimesec is stored with a point. Swapping it for a comma lets the
                         ' implicit conversion read it under a comma-decimal culture.
                         LAPVERRECHNET = LAPVERRECHNET - Replace(ERGEBNIS, ".", ",")
