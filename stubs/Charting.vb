@@ -117,7 +117,9 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
                 Using g = Graphics.FromImage(bild)
                     Zeichnen(g)
                 End Using
-                bild.Save(imageFileName, format)
+                Using datei As New IO.FileStream(imageFileName, IO.FileMode.Create)
+                    bild.Save(datei, format)
+                End Using
             End Using
         End Sub
 

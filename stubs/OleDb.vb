@@ -20,7 +20,7 @@ Namespace Global.System.Data.OleDb
         Public Sub Open()
             ' "Data Source=" is a Windows path; the native open needs forward slashes.
             Dim pfad As String = Regex.Match(ConnectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase).Groups(1).Value
-            Sqlite = New SqliteConnection("Data Source=" & pfad.Replace("\"c, "/"c) & ";Default Timeout=30")
+            Sqlite = New SqliteConnection("Data Source=" & pfad.Replace("\"c, "/"c) & ";Default Timeout=30;Journal Mode=Wal")
             Sqlite.Open()
         End Sub
 

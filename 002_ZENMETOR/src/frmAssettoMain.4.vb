@@ -154,7 +154,7 @@ Partial Public Class frmAssettoMain
                             & "'" & SqlText(DataReader("model")) & "', " _
                             & "'" & SqlText(DataReader("skin")) & "', " _
                             & i + 1 & ", " _
-                            & "'" & modServerresult.stime(LAPVERRECHNET) & "', " _
+                            & "'" & Mid(modServerresult.stime(LAPVERRECHNET), 4) & "', " _
                             & Replace(LAPVERRECHNET, ",", ".") & ", " _
                             & "'Race', " _
                             & "'" & SqlText(DataReader("serveralias")) & "')"
@@ -165,8 +165,6 @@ Partial Public Class frmAssettoMain
                     End If
                 Next
 
-
-                CALCULATE_KUMUL_MISSING_LAP(DRIVER)
 
                 READ_SQL("select sum(laptimesec) as ERGEBNIS from Racelog  where driver = '" & SqlText(DRIVER) & "'")
                 Dim RACETIME_RAW As Double = ERGEBNIS
@@ -192,6 +190,8 @@ Partial Public Class frmAssettoMain
             READ_SQL("select sum(laptimesec) as ERGEBNIS from Racelog  where driver = '" & SqlText(DRIVER) & "'")
             EXECUTE_SQL("update result set racetimesec = '" & SqlText(ERGEBNIS) & "' where driver = '" & SqlText(DRIVER) & "'")
         End If
+        ' The running total is rebuilt from the laps kept (and rebuilt) above.
+        CALCULATE_KUMUL_MISSING_LAP(DRIVER)
 
         Dim RACETIME As Double = ERGEBNIS
         ' A TimeSpan has 10,000,000 ticks per second. Example: 684.5 s gives 00:11:24.500. Only
