@@ -344,7 +344,7 @@ Partial Public Class frmAssettoMain
             ' DateTime.Parse on a time-only text fills in a date. Taking TimeOfDay keeps just the
             ' clock part, so the two values add as durations.
             Dim laptime As New TimeSpan(DateTime.Parse(DGV.Rows(row.Index).Cells("zeit").Value).TimeOfDay.Ticks)
-            Dim laptimmesek As New TimeSpan(DateTime.Parse(DGV.Rows(row.Index).Cells("laptime").Value).TimeOfDay.Ticks)
+            Dim laptimmesek As New TimeSpan(DateTime.Parse("00:" & DGV.Rows(row.Index).Cells("laptime").Value).TimeOfDay.Ticks)
 
             Dim totaltime As TimeSpan = New TimeSpan(0)
             totaltime = laptime.Add(laptimmesek)

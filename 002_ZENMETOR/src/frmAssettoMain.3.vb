@@ -123,6 +123,31 @@ Partial Public Class frmAssettoMain
     End Sub
 
 
+    Private Sub Button12_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button12.Click
+        ADD_TO_FILE_LIST()
+    End Sub
+
+    ''' <summary>
+    ''' Uploads each marked file of html\ to sServer, one after the other.
+    ''' </summary>
+    Private Sub btUpload_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btUpload.Click
+        For Each DATEI As String In ListBox1.SelectedItems
+            ProgressBar1.Value = 0
+            UploadFTP(EXEPFAD & "\html\" & DATEI, DATEI, sServer, USER, PASS)
+            Do While modFTPUpload.Upload.IsBusy
+                Application.DoEvents()
+            Loop
+        Next
+    End Sub
+
+    Private Sub rbEvent_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbWochenevent.CheckedChanged, rbSpontan.CheckedChanged, rbSerienevent.CheckedChanged
+        txtFTPOrdner.Visible = rbSerienevent.Checked
+        If rbWochenevent.Checked Then sServer = "ftp://ftp.example/" & Date.Now.Year & "/Wochenevents/"
+        If rbSpontan.Checked Then sServer = "ftp://ftp.example/" & Date.Now.Year & "/Spontanevents/"
+        If rbSerienevent.Checked Then sServer = "ftp://ftp.example/" & Date.Now.Year & "/" & txtFTPOrdner.Text & "/"
+        LinkLabel1.Text = sServer
+    End Sub
+
     Private Sub CHECK_FOR_UPDATES()
 
         Dim sVersionurl As String

@@ -56,7 +56,27 @@ Module Programm
         Return ERGEBNIS
     End Function
 
+    Public ReadOnly Meldungen As New List(Of String)
+    Private WithEvents Uhr As New Timer With {.Interval = 50}
+    Private Antworten As New Queue(Of String)
+
+    ''' <summary>Beantwortet die nächsten Meldungen der Reihe nach mit diesen Knöpfen und merkt sich ihre Texte.</summary>
+    Public Sub Antworte(ParamArray knoepfe As String())
+        Meldungen.Clear()
+        Antworten = New Queue(Of String)(knoepfe)
+        Uhr.Start()
+    End Sub
+
+    Private Sub Uhr_Tick(sender As Object, e As EventArgs) Handles Uhr.Tick
+        For Each fenster In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+            Meldungen.Add(CStr(fenster.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fenster)))
+            Dim knopf = If(Antworten.Count > 0, Antworten.Dequeue(), "OK")
+            fenster.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = knopf).PerformClick()
+        Next
+    End Sub
+
     Public Sub Schliesse(ByVal f As frmAssettoMain)
+        Uhr.Stop()
         f.Close()
         f.Dispose()
     End Sub
