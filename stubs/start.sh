@@ -16,7 +16,7 @@ fi
 FTPROOT=${FTPROOT:-/tmp/zenmetor-ftp}
 mkdir -p "$FTPROOT/$(date +%Y)/Wochenevents" "$FTPROOT/$(date +%Y)/Spontanevents"
 if ! (exec 3<>/dev/tcp/127.0.0.1/21) 2>/dev/null; then
-  nohup python3 -m pyftpdlib -i 127.0.0.1 -p 21 -w -d "$FTPROOT" -u ftpuser -P '<FTP_PASSWORD>' >/dev/null 2>&1 &
+  nohup /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 21 -w -d "$FTPROOT" -u ftpuser -P '<FTP_PASSWORD>' >/dev/null 2>&1 &
 fi
 for port in 80 21; do
   for i in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null && break; sleep 0.2; done

@@ -33,7 +33,11 @@ Public Class frmUpdater
             Dim http_grep As String = IZP
             Application.DoEvents()
             TSLabel1.Text = "Download gestartet"
-            httpclient.DownloadFile(New Uri(http_grep), PZP)
+            ' The asynchronous download reports its progress to httpclient_DownloadProgressChanged.
+            httpclient.DownloadFileAsync(New Uri(http_grep), PZP)
+            Do While httpclient.IsBusy
+                Application.DoEvents()
+            Loop
             Application.DoEvents()
 
         Catch ex As Exception
@@ -46,7 +50,7 @@ Public Class frmUpdater
         Dim NStart As MsgBoxResult = MsgBox("Update wurde heruntergeladen! Soll ZENMETOR Auswertung gestartet werden?", MsgBoxStyle.YesNo)
 
         If NStart = vbYes Then
-            Process.Start(Application.StartupPath & "\" & "ZENMETOR.exe")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "ZENMETOR.exe"))
         End If
 
     End Sub
@@ -56,7 +60,7 @@ Public Class frmUpdater
         Dim NStop As MsgBoxResult = MsgBox("Update wird nicht durchgeführt! Soll ZENMETOR Auswertung gestartet werden?", MsgBoxStyle.YesNo)
 
         If NStop = vbYes Then
-            Process.Start(Application.StartupPath & "\" & "ZENMETOR.exe")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "ZENMETOR.exe"))
             End
         Else
             End

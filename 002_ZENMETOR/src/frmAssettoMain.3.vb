@@ -174,7 +174,7 @@ Partial Public Class frmAssettoMain
                 If MsgBox("Es ist eine neue Version verfügbar! Update ausführen?", vbYesNo + vbInformation, "Update verfügbar") = vbYes Then
                     ' Updater.exe is expected in the program folder. End stops the process at once
                     ' without running form closing events.
-                    Process.Start(EXEPFAD & "\Updater.exe")
+                    Process.Start(IO.Path.Combine(EXEPFAD, "Updater.exe"))
                     End
                 End If
             End If
@@ -185,7 +185,7 @@ Partial Public Class frmAssettoMain
             ' table, not with the program version.
             If nVersionDB > ERGEBNIS Then
                 If MsgBox("Es ist eine neue Datenbank Version verfügbar! Update ausführen?", vbYesNo + vbInformation, "Update verfügbar") = vbYes Then
-                    Process.Start(EXEPFAD & "\Updater.exe")
+                    Process.Start(IO.Path.Combine(EXEPFAD, "Updater.exe"))
                     End
                 End If
             End If

@@ -261,3 +261,24 @@ Public Class AuswertungTests
         End Try
     End Sub
 End Class
+
+Public Class LogdateiOeffnenTests
+    <Fact>
+    Public Sub Logdatei_oeffnen_waehlt_den_Log_und_leert_die_Tabellen()
+        Dim f = StarteMitLog()
+        Try
+            Dim log = Path.Combine(EXEPFAD, "logfiles", "2014-11-15.txt")
+            f.chkAutomatisch.Checked = False
+            Waehle(f.OpenFileDialog1, log)
+            Antworte("OK")
+            f.ToolStripButton1.PerformClick()
+            Assert.Equal(log, f.TSLLogfile.Text)
+            Assert.Equal("0", Wert("select count(*) + (select count(*) from qualylog) + (select count(*) from result) as ergebnis from racelog"))
+            Assert.False(f.TSAnalyseStart.Enabled)
+            Assert.Equal(1, f.TabControl1.SelectedIndex)
+            Assert.StartsWith("Logfile ist ausgewählt", Meldungen.Single())
+        Finally
+            Schliesse(f)
+        End Try
+    End Sub
+End Class

@@ -6,17 +6,23 @@ Imports System.Reflection
 Module Programm
     Public ReadOnly TestOrdner As String = AppDomain.CurrentDomain.BaseDirectory
 
-    ''' <summary>Legt einen Programmordner mit frischer AC.mdb an und zeigt darin das Hauptfenster.</summary>
-    Public Function Starte() As frmAssettoMain
+    ''' <summary>Ein Programmordner wie ausgeliefert: beide Programme, frische AC.mdb, Templates, html\, logfiles\.</summary>
+    Public Function NeuerOrdner() As String
         Dim ordner = Path.Combine(Path.GetTempPath(), "zenmetor_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(ordner, "html"))
         Directory.CreateDirectory(Path.Combine(ordner, "logfiles"))
         Directory.CreateDirectory(Path.Combine(ordner, "Templates"))
-        For Each datei In Directory.GetFiles(Path.Combine(TestOrdner, "Templates"))
-            File.Copy(datei, Path.Combine(ordner, "Templates", Path.GetFileName(datei)))
+        For Each datei In Directory.GetFiles(TestOrdner, "*.dll").Concat({"ZENMETOR.exe", "ZENMETOR.exe.config", "Updater.exe"}.Select(Function(n) Path.Combine(TestOrdner, n))).Concat(Directory.GetFiles(Path.Combine(TestOrdner, "Templates")))
+            File.Copy(datei, Path.Combine(ordner, datei.Substring(TestOrdner.Length).TrimStart("/"c)))
         Next
         Dim sqlite = Process.Start(New ProcessStartInfo("sh", "-c ""sqlite3 AC.mdb < '" & Path.Combine(TestOrdner, "AC.sql") & "'""") With {.WorkingDirectory = ordner, .UseShellExecute = False})
         sqlite.WaitForExit()
+        Return ordner
+    End Function
+
+    ''' <summary>Zeigt das Hauptfenster in einem neuen Programmordner.</summary>
+    Public Function Starte() As frmAssettoMain
+        Dim ordner = NeuerOrdner()
         modVariablen.EXEPFAD = ordner
         modVariablen.sConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ordner & "\AC.mdb;"
         Dim f = Global.ZENMETOR.My.MyProject.Forms.frmAssettoMain
@@ -67,7 +73,26 @@ Module Programm
         Uhr.Start()
     End Sub
 
+    ''' <summary>Wählt im offenen Dateidialog diese Datei.</summary>
+    Public Sub Waehle(ByVal fenster As FileDialog, ByVal datei As String)
+        Dialog = fenster
+        Dateiname = datei
+        Uhr.Start()
+    End Sub
+
+    Private Dialog As FileDialog
+    Private Dateiname As String
+
+    Private Function Privat(ByVal name As String) As Object
+        Return GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog)
+    End Function
+
     Private Sub Uhr_Tick(sender As Object, e As EventArgs) Handles Uhr.Tick
+        If Dialog IsNot Nothing AndAlso CType(Privat("form"), Form).Visible Then
+            CType(Privat("fileNameComboBox"), ComboBox).Text = Dateiname
+            CType(Privat("openSaveButton"), Button).PerformClick()
+            Dialog = Nothing
+        End If
         For Each fenster In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
             Meldungen.Add(CStr(fenster.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fenster)))
             Dim knopf = If(Antworten.Count > 0, Antworten.Dequeue(), "OK")
@@ -79,5 +104,32 @@ Module Programm
         Uhr.Stop()
         f.Close()
         f.Dispose()
+    End Sub
+End Module
+
+''' <summary>Die Programme als eigene Prozesse, bedient über xdotool.</summary>
+Module Prozesse
+    Public Function StarteProgramm(ByVal exe As String, ByVal ordner As String) As Process
+        Return Process.Start(New ProcessStartInfo("mono", exe) With {.WorkingDirectory = ordner, .UseShellExecute = False})
+    End Function
+
+    ''' <summary>Drückt Tasten im Fenster, dessen Titel auf das Muster passt.</summary>
+    Public Sub Taste(ByVal titel As String, ByVal tasten As String)
+        Dim x = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name """ & titel & """ windowfocus --sync key --delay 200 " & tasten) With {.UseShellExecute = False})
+        If Not x.WaitForExit(30000) Then x.Kill()
+    End Sub
+
+    Public Sub Warte(ByVal bedingung As Func(Of Boolean))
+        Dim bis = Now.AddSeconds(30)
+        While Not bedingung() AndAlso Now < bis
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.True(bedingung())
+    End Sub
+
+    Public Sub Beende(ByVal ParamArray namen As String())
+        For Each name In namen
+            Process.Start(New ProcessStartInfo("pkill", "-f " & name) With {.UseShellExecute = False}).WaitForExit()
+        Next
     End Sub
 End Module

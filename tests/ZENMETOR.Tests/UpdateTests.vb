@@ -1,0 +1,53 @@
+' Update check and Updater run as their own processes: both end the process with End.
+Public Class UpdateTests
+    Private Shared ReadOnly Updates As String = Path.GetFullPath(Path.Combine(TestOrdner, "..", "..", "..", "..", "..", "stubs", "updates"))
+
+    <Fact>
+    Public Sub Updater_zeigt_ChangeLog_laedt_ZENMETOR_und_startet_es()
+        Dim ordner = NeuerOrdner()
+        File.Delete(Path.Combine(ordner, "ZENMETOR.exe"))
+        Dim updater = StarteProgramm("Updater.exe", ordner)
+        Try
+            Warte(Function() File.Exists(Path.Combine(ordner, "ChangeLog.txt")) AndAlso New FileInfo(Path.Combine(ordner, "ChangeLog.txt")).Length > 0)
+            Assert.Equal("4", File.ReadAllText(Path.Combine(ordner, "VersionUpdater.txt")).Trim())
+            Assert.Equal(File.ReadAllText(Path.Combine(Updates, "ChangeLog.txt")), File.ReadAllText(Path.Combine(ordner, "ChangeLog.txt")))
+            Taste("ZENMETOR Updater", "Return")
+            Warte(Function() File.Exists(Path.Combine(ordner, "ZENMETOR.exe")) AndAlso New FileInfo(Path.Combine(ordner, "ZENMETOR.exe")).Length = New FileInfo(Path.Combine(Updates, "ZENMETOR.exe")).Length)
+            Taste("^Updater$", "Return")
+            Warte(Function() File.Exists(Path.Combine(ordner, "AC.mdb-wal")))
+        Finally
+            Beende("Updater.exe", "ZENMETOR.exe")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Updater_Cancel_bietet_ZENMETOR_an_und_endet()
+        Dim ordner = NeuerOrdner()
+        Dim updater = StarteProgramm("Updater.exe", ordner)
+        Try
+            Warte(Function() File.Exists(Path.Combine(ordner, "ChangeLog.txt")) AndAlso New FileInfo(Path.Combine(ordner, "ChangeLog.txt")).Length > 0)
+            Taste("ZENMETOR Updater", "Tab Return")
+            Taste("^Updater$", "Return")
+            Warte(Function() updater.HasExited)
+            Warte(Function() File.Exists(Path.Combine(ordner, "AC.mdb-wal")))
+        Finally
+            Beende("Updater.exe", "ZENMETOR.exe")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Neuere_Version_bietet_Update_an_und_startet_den_Updater()
+        Dim ordner = NeuerOrdner()
+        Dim version = Path.Combine(Updates, "Version.txt")
+        File.WriteAllText(version, "5")
+        Try
+            Dim zenmetor = StarteProgramm("ZENMETOR.exe", ordner)
+            Taste("^Update verf", "Return")
+            Warte(Function() File.Exists(Path.Combine(ordner, "VersionUpdater.txt")))
+            Warte(Function() zenmetor.HasExited)
+        Finally
+            File.WriteAllText(version, "4" & vbLf)
+            Beende("Updater.exe", "ZENMETOR.exe")
+        End Try
+    End Sub
+End Class
