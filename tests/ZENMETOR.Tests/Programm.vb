@@ -23,6 +23,8 @@ Module Programm
     ''' <summary>Zeigt das Hauptfenster in einem neuen Programmordner.</summary>
     Public Function Starte() As frmAssettoMain
         Dim ordner = NeuerOrdner()
+        ' Events of asynchronous work come back on this thread, as on the program's own UI thread.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         modVariablen.EXEPFAD = ordner
         modVariablen.sConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ordner & "\AC.mdb;"
         Dim f = Global.ZENMETOR.My.MyProject.Forms.frmAssettoMain
@@ -115,7 +117,7 @@ Module Prozesse
 
     ''' <summary>Drückt Tasten im Fenster, dessen Titel auf das Muster passt.</summary>
     Public Sub Taste(ByVal titel As String, ByVal tasten As String)
-        Dim x = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name """ & titel & """ windowfocus --sync key --delay 200 " & tasten) With {.UseShellExecute = False})
+        Dim x = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name """ & titel & """ windowfocus --sync sleep 1 key --delay 200 " & tasten) With {.UseShellExecute = False})
         If Not x.WaitForExit(30000) Then x.Kill()
     End Sub
 
