@@ -33,11 +33,15 @@ Public Class frmUpdater
             Dim http_grep As String = IZP
             Application.DoEvents()
             TSLabel1.Text = "Download gestartet"
-            ' The asynchronous download reports its progress to httpclient_DownloadProgressChanged.
+            ' The asynchronous download reports its progress to httpclient_DownloadProgressChanged;
+            ' its error is raised here as the synchronous one was.
+            Dim fehler As Exception = Nothing
+            AddHandler httpclient.DownloadFileCompleted, Sub(s, ev) fehler = ev.Error
             httpclient.DownloadFileAsync(New Uri(http_grep), PZP)
             Do While httpclient.IsBusy
                 Application.DoEvents()
             Loop
+            If fehler IsNot Nothing Then Throw fehler
             Application.DoEvents()
 
         Catch ex As Exception
