@@ -21,6 +21,11 @@ Public Class FtpTests
             f.btUpload.PerformClick()
             Assert.Equal("Seite A", VomServer("Wochenevents", a))
             Assert.Equal("Seite B", VomServer("Wochenevents", b))
+            ' The last upload's end reaches the form through its message loop.
+            Dim bis = Now.AddSeconds(10)
+            While f.ProgressBar1.Value < 100 AndAlso Now < bis
+                Application.DoEvents()
+            End While
             Assert.Equal(100, f.ProgressBar1.Value)
             f.rbSpontan.Checked = True
             Assert.Equal("ftp://ftp.example/" & Date.Now.Year & "/Spontanevents/", f.LinkLabel1.Text)

@@ -115,9 +115,9 @@ Module Prozesse
         Return Process.Start(New ProcessStartInfo("mono", exe) With {.WorkingDirectory = ordner, .UseShellExecute = False})
     End Function
 
-    ''' <summary>Drückt Tasten im Fenster, dessen Titel auf das Muster passt.</summary>
-    Public Sub Taste(ByVal titel As String, ByVal tasten As String)
-        Dim x = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name """ & titel & """ windowfocus --sync sleep 1 key --delay 200 " & tasten) With {.UseShellExecute = False})
+    ''' <summary>Klickt mit der Maus auf den Knopf, dessen Aufschrift so beginnt (unter X ein eigenes Fenster).</summary>
+    Public Sub Klicke(ByVal knopf As String)
+        Dim x = Process.Start(New ProcessStartInfo("xdotool", "search --sync --onlyvisible --name ""^" & knopf & """ mousemove --window %1 5 5 sleep 0.5 click 1") With {.UseShellExecute = False})
         If Not x.WaitForExit(30000) Then x.Kill()
     End Sub
 

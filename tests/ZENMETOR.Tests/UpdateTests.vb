@@ -11,9 +11,9 @@ Public Class UpdateTests
             Warte(Function() File.Exists(Path.Combine(ordner, "ChangeLog.txt")) AndAlso New FileInfo(Path.Combine(ordner, "ChangeLog.txt")).Length > 0)
             Assert.Equal("4", File.ReadAllText(Path.Combine(ordner, "VersionUpdater.txt")).Trim())
             Assert.Equal(File.ReadAllText(Path.Combine(Updates, "ChangeLog.txt")), File.ReadAllText(Path.Combine(ordner, "ChangeLog.txt")))
-            Taste("ZENMETOR Updater", "Return")
+            Klicke("Update ausf")
             Warte(Function() File.Exists(Path.Combine(ordner, "ZENMETOR.exe")) AndAlso New FileInfo(Path.Combine(ordner, "ZENMETOR.exe")).Length = New FileInfo(Path.Combine(Updates, "ZENMETOR.exe")).Length)
-            Taste("^Updater$", "Return")
+            Klicke("Yes")
             Warte(Function() File.Exists(Path.Combine(ordner, "AC.mdb-wal")))
         Finally
             Beende("Updater.exe", "ZENMETOR.exe")
@@ -26,8 +26,8 @@ Public Class UpdateTests
         Dim updater = StarteProgramm("Updater.exe", ordner)
         Try
             Warte(Function() File.Exists(Path.Combine(ordner, "ChangeLog.txt")) AndAlso New FileInfo(Path.Combine(ordner, "ChangeLog.txt")).Length > 0)
-            Taste("ZENMETOR Updater", "Tab Return")
-            Taste("^Updater$", "Return")
+            Klicke("Cancel")
+            Klicke("Yes")
             Warte(Function() updater.HasExited)
             Warte(Function() File.Exists(Path.Combine(ordner, "AC.mdb-wal")))
         Finally
@@ -42,7 +42,7 @@ Public Class UpdateTests
         File.WriteAllText(version, "5")
         Try
             Dim zenmetor = StarteProgramm("ZENMETOR.exe", ordner)
-            Taste("^Update verf", "Return")
+            Klicke("Yes")
             Warte(Function() File.Exists(Path.Combine(ordner, "VersionUpdater.txt")))
             Warte(Function() zenmetor.HasExited)
         Finally
