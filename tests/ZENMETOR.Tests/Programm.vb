@@ -106,6 +106,7 @@ Module Programm
         Uhr.Stop()
         f.Close()
         f.Dispose()
+        Directory.Delete(EXEPFAD, True)
     End Sub
 End Module
 
@@ -129,9 +130,11 @@ Module Prozesse
         Assert.True(bedingung())
     End Sub
 
-    Public Sub Beende(ByVal ParamArray namen As String())
-        For Each name In namen
+    ''' <summary>Beendet beide Programme und räumt ihren Ordner weg.</summary>
+    Public Sub Beende(ByVal ordner As String)
+        For Each name In {"Updater.exe", "ZENMETOR.exe"}
             Process.Start(New ProcessStartInfo("pkill", "-f " & name) With {.UseShellExecute = False}).WaitForExit()
         Next
+        Directory.Delete(ordner, True)
     End Sub
 End Module

@@ -16,7 +16,7 @@ Public Class UpdateTests
             Klicke("Yes")
             Warte(Function() File.Exists(Path.Combine(ordner, "AC.mdb-wal")))
         Finally
-            Beende("Updater.exe", "ZENMETOR.exe")
+            Beende(ordner)
         End Try
     End Sub
 
@@ -31,7 +31,7 @@ Public Class UpdateTests
             Warte(Function() updater.HasExited)
             Warte(Function() File.Exists(Path.Combine(ordner, "AC.mdb-wal")))
         Finally
-            Beende("Updater.exe", "ZENMETOR.exe")
+            Beende(ordner)
         End Try
     End Sub
 
@@ -47,7 +47,7 @@ Public Class UpdateTests
             Warte(Function() zenmetor.HasExited)
         Finally
             File.WriteAllText(version, "4" & vbLf)
-            Beende("Updater.exe", "ZENMETOR.exe")
+            Beende(ordner)
         End Try
     End Sub
 End Class
