@@ -14,9 +14,7 @@ Public Class AuswertungTests
     Public Sub Logdatei_lesen_fuellt_Rennen_Qualifikation_und_Training()
         Dim f = Starte()
         Try
-            Dim log = Path.Combine(EXEPFAD, "logfiles", "tmp.txt")
-            File.Copy(Path.Combine(TestOrdner, "Rennlog.txt"), log)
-            GetType(frmAssettoMain).GetField("LOGDATEI", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, log)
+            WaehleTestlog(f)
             f.chkTraining.Checked = True
             f.TSLogLesen.Enabled = True
             Antworte("OK")

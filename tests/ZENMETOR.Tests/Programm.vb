@@ -49,12 +49,17 @@ Module Programm
         Return GetType(frmAssettoMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
     End Function
 
-    ''' <summary>Liest den Testlog wie "Logdatei lesen" nach "Logdatei öffnen".</summary>
-    Public Function StarteMitLog() As frmAssettoMain
-        Dim f = Starte()
+    ''' <summary>Legt den Testlog als logfiles\tmp.txt ab und wählt ihn, wie "START AUSWERTUNG !" es tut.</summary>
+    Public Sub WaehleTestlog(ByVal f As frmAssettoMain)
         Dim log = Path.Combine(EXEPFAD, "logfiles", "tmp.txt")
         File.Copy(Path.Combine(TestOrdner, "Rennlog.txt"), log)
         GetType(frmAssettoMain).GetField("LOGDATEI", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, log)
+    End Sub
+
+    ''' <summary>Liest den Testlog wie "Logdatei lesen".</summary>
+    Public Function StarteMitLog() As frmAssettoMain
+        Dim f = Starte()
+        WaehleTestlog(f)
         Rufe(f, "LOGDATEI_LESEN_START")
         Return f
     End Function
