@@ -2,13 +2,19 @@
 Public Class UpdateTests
     Private Shared ReadOnly Updates As String = Path.GetFullPath(Path.Combine(TestOrdner, "..", "..", "..", "..", "..", "stubs", "updates"))
 
+    ''' <summary>Startet den Updater und wartet, bis er den ChangeLog geladen hat.</summary>
+    Private Shared Function StarteUpdater(ByVal ordner As String) As Process
+        Dim updater = StarteProgramm("Updater.exe", ordner)
+        Warte(Function() File.Exists(Path.Combine(ordner, "ChangeLog.txt")) AndAlso New FileInfo(Path.Combine(ordner, "ChangeLog.txt")).Length > 0)
+        Return updater
+    End Function
+
     <Fact>
     Public Sub Updater_zeigt_ChangeLog_laedt_ZENMETOR_und_startet_es()
         Dim ordner = NeuerOrdner()
         File.Delete(Path.Combine(ordner, "ZENMETOR.exe"))
-        Dim updater = StarteProgramm("Updater.exe", ordner)
+        StarteUpdater(ordner)
         Try
-            Warte(Function() File.Exists(Path.Combine(ordner, "ChangeLog.txt")) AndAlso New FileInfo(Path.Combine(ordner, "ChangeLog.txt")).Length > 0)
             Assert.Equal("4", File.ReadAllText(Path.Combine(ordner, "VersionUpdater.txt")).Trim())
             Assert.Equal(File.ReadAllText(Path.Combine(Updates, "ChangeLog.txt")), File.ReadAllText(Path.Combine(ordner, "ChangeLog.txt")))
             Klicke("Update ausf")
@@ -23,9 +29,8 @@ Public Class UpdateTests
     <Fact>
     Public Sub Updater_Cancel_bietet_ZENMETOR_an_und_endet()
         Dim ordner = NeuerOrdner()
-        Dim updater = StarteProgramm("Updater.exe", ordner)
+        Dim updater = StarteUpdater(ordner)
         Try
-            Warte(Function() File.Exists(Path.Combine(ordner, "ChangeLog.txt")) AndAlso New FileInfo(Path.Combine(ordner, "ChangeLog.txt")).Length > 0)
             Klicke("Cancel")
             Klicke("Yes")
             Warte(Function() updater.HasExited)
