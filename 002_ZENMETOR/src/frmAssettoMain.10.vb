@@ -17,13 +17,13 @@ Partial Public Class frmAssettoMain
 
     ''' <summary>
     ''' Both the old and the new radio button raise CheckedChanged, so only the one now checked
-    ''' reloads. SRVhtml records the server chosen for HTML output, with "" meaning all.
+    ''' reloads. SRVhtml records the server chosen for HTML output, with "0" meaning all.
     ''' </summary>
     Private Sub RadioButtons3Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbFahrer.CheckedChanged, rbRunde.CheckedChanged, rbStrecke.CheckedChanged
         Dim rb = CType(sender, RadioButton)
         If rb.Checked = True Then
             Select Case rb.Name
-                Case "rbRunde" : READ_RESULT("SELECT * FROM result order by pos asc") : SRVhtml = ""
+                Case "rbRunde" : READ_RESULT("SELECT * FROM result order by pos asc") : SRVhtml = "0"
                 Case "rbFahrer" : READ_RESULT("SELECT * FROM result where server = 1 order by serverpos asc") : SRVhtml = "1"
                 Case "rbStrecke" : READ_RESULT("SELECT * FROM result where server = 2 order by serverpos asc") : SRVhtml = "2"
             End Select

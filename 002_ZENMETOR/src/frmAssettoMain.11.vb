@@ -238,7 +238,7 @@ Partial Public Class frmAssettoMain
 
         Cursor = Cursors.WaitCursor
 
-        rbAlles.Checked = True
+        rbResultAlles.Checked = True
 
         If DGVResult.Rows.Count > 0 Then
             Call HTML_Standard()

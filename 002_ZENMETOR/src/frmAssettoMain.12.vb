@@ -397,11 +397,10 @@ Partial Public Class frmAssettoMain
 
                 End Try
 
-                ' The gap is written only for the cars behind the leader, and only while
-                ' LINKS_ZELLE is below MAXRACELAPS - 1. It goes into the "-" column of the car
+                ' The gap is written for every car behind the leader. It goes into the "-" column of the car
                 ' ahead: for P2 at column 4, column 3 gets P2's cumulative time minus P1's
                 ' cumulative time in column 2. For example, 185.2 - 183.0 gives "+ 2.2".
-                If LINKS_ZELLE > 3 And LINKS_ZELLE < MAXRACELAPS - 1 Then
+                If LINKS_ZELLE > 3 Then
                     DGVGaps.Rows(X).Cells(LINKS_ZELLE - 1).Value = "+ " & DGVGaps.Rows(X).Cells(LINKS_ZELLE + 1).Value - DGVGaps.Rows(X).Cells(LINKS_ZELLE - 2).Value
                 End If
                 ' OVERTAKES SUMMIEREN

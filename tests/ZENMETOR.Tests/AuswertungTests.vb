@@ -71,6 +71,8 @@ Public Class AuswertungTests
             ' Repeated start: only Gustav's last start counts, and his running total starts there.
             Assert.Equal("1", Wert("select count(*) as ergebnis from racelog where driver = 'Gustav' and lapnumber = 1"))
             Assert.Equal("99", Wert("select kumuliert as ergebnis from racelog where driver = 'Gustav' and lapnumber = 1"))
+            ' Lap times with decimals read back as stored: 95 + 95,2 gives exactly 190,2.
+            Assert.Equal("190.2", Wert("select cast(kumuliert as text) as ergebnis from racelog where driver = 'Anton' and lapnumber = 2"))
             ' Second track: only the track with the most laps stays.
             Assert.Equal("0", Wert("select count(*) as ergebnis from racelog where trackname <> 'ks_monza'"))
             Dim incidents = CStr(Feld(f, "INCIDENTS"))
@@ -91,6 +93,8 @@ Public Class AuswertungTests
             Assert.Equal(11, f.DGVGaps.Rows.Count)
             Assert.Equal("Anton", f.DGVGaps.Rows(10).Cells(1).Value)
             Assert.Equal("+ 10", f.DGVGaps.Rows(10).Cells(3).Value)
+            ' Every car behind P2 gets its gap too.
+            Assert.Equal({"+ 1", "+ 4", "+ 15"}, {f.DGVGaps.Rows(1).Cells(3).Value, f.DGVGaps.Rows(1).Cells(6).Value, f.DGVGaps.Rows(1).Cells(9).Value})
             Assert.Equal("10", Wert("select LL as ergebnis from result where driver = 'Anton'"))
             Assert.Equal("1", Wert("select OVT as ergebnis from result where driver = 'Carl'"))
             Assert.Equal({"Anton", "Berta", "Dora", "Carl"}, f.pChart.Series.Select(Function(s) s.Name).ToArray())
@@ -112,6 +116,20 @@ Public Class AuswertungTests
             f.cbDriver.SelectedItem = "Anton"
             Assert.Equal(10, f.DGV.Rows.Count)
             Assert.Equal(2, f.DGVq.Rows.Count)
+        Finally
+            Schliesse(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Runden_dann_Analyse_Start_fuellt_die_Grids()
+        Dim f = StarteMitLog()
+        Try
+            f.rbFahrer.Checked = True
+            f.rbRunde.Checked = True
+            Rufe(f, "ANALYSE_START")
+            Assert.Equal(7, f.DGVResult.Rows.Count)
+            Assert.Equal(10, f.DGVlapbylap.Rows.Count)
         Finally
             Schliesse(f)
         End Try
@@ -180,7 +198,10 @@ Public Class AuswertungTests
     Public Sub Html_fuer_alle_Server_mit_gepacktem_Log()
         Dim f = Ausgewertet()
         Try
+            ' Started from a server view, the overall page still holds every driver.
+            f.rbAllesS1.Checked = True
             f.ToolStripButton3.PerformClick()
+            Assert.Contains("6 / 7 sind angekommen", File.ReadAllText(Path.Combine(EXEPFAD, "html", "2014_11_15_Gesamt.html")))
             Dim html = Directory.GetFiles(Path.Combine(EXEPFAD, "html")).Select(Function(x) Path.GetFileName(x)).ToList()
             For Each name In {"Gesamt.html", "Server1.html", "Server2.html", "Gaps_Server_1.html", "Positions_Server_2.png", "log.7z"}
                 Assert.Contains("2014_11_15_" & name, html)
