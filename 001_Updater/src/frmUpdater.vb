@@ -29,19 +29,23 @@ Public Class frmUpdater
         TSLabel1.Text = "Verbindung wird hergestellt"
 
         Try
+            If httpclient IsNot Nothing Then httpclient.Dispose()
             httpclient = New System.Net.WebClient()
             Dim http_grep As String = IZP
             Application.DoEvents()
             TSLabel1.Text = "Download gestartet"
             ' The asynchronous download reports its progress to httpclient_DownloadProgressChanged;
-            ' its error is raised here as the synchronous one was.
+            ' its error is raised here as the synchronous one was. It goes to ZENMETOR.exe.neu, and
+            ' only a complete download replaces the installed program.
             Dim fehler As Exception = Nothing
             AddHandler httpclient.DownloadFileCompleted, Sub(s, ev) fehler = ev.Error
-            httpclient.DownloadFileAsync(New Uri(http_grep), PZP)
+            httpclient.DownloadFileAsync(New Uri(http_grep), PZP & ".neu")
             Do While httpclient.IsBusy
                 Application.DoEvents()
             Loop
             If fehler IsNot Nothing Then Throw fehler
+            IO.File.Copy(PZP & ".neu", PZP, True)
+            IO.File.Delete(PZP & ".neu")
             Application.DoEvents()
 
         Catch ex As Exception
@@ -73,7 +77,7 @@ Public Class frmUpdater
     End Sub
 
     Private Sub frmUpdater_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-
+        If httpclient IsNot Nothing Then httpclient.Dispose()
     End Sub
 
     Private Sub frmUpdater_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -139,6 +139,8 @@ Partial Public Class frmAssettoMain
                 EXECUTE_SQL("UPDATE result set LAPSCALC = laps where DRIVER = '" & SQL_TEXT(DRIVER) & "'")
             End If
         End While
+        reader.Close()
+        conn.Close()
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimebrutto asc")
     End Sub
 
@@ -210,8 +212,8 @@ Partial Public Class frmAssettoMain
         If chkS8.Checked = True Then SBBurl = SBBurl & "8,"
 
         ' This strips the trailing comma. For servers 1 and 3 the tail becomes
-        ' "&serveralias=(1,3)". If no server is checked, it strips the "(" instead.
-        SBBurl = SBBurl.Substring(0, SBBurl.Length() - 1)
+        ' "&serveralias=(1,3)". If no server is checked, it stays "&serveralias=()".
+        SBBurl = SBBurl.TrimEnd(","c)
         txtaddressstring.Text = SBBurl & ")"
 
         Dim parameter As String

@@ -135,6 +135,8 @@ Partial Public Class frmAssettoMain
             EXECUTE_SQL("UPDATE result set DIFFTEXT = '" & CurrentGap & "' where driver = '" & Replace(CurrentDriver, "'", "''") & "'")
 
         Loop
+        dr.Close()
+        cn.Close()
 
         ' This is the overall order: more counted laps first, then the smaller remaining gap.
         READ_RESULT("SELECT * FROM result order by lapscalc desc, racetimebrutto asc")

@@ -450,7 +450,9 @@ Partial Public Class frmAssettoMain
         ' there are no drivers.
         Try
 
-            DGVGaps.Columns("racetime").Visible = False
+            For Each SPALTE As DataGridViewColumn In DGVGaps.Columns
+                If SPALTE.Name = "racetime" Then SPALTE.Visible = False
+            Next
 
         Catch ex As Exception
 

@@ -81,8 +81,7 @@ Partial Public Class frmAssettoMain
         txtdatumbis.Text = txtdatumvon.Text
         Me.Cursor = Cursors.Arrow
 
-        ' The update check runs on a worker thread once Load has done its own queries: it reads
-        ' the shared ERGEBNIS too.
+        ' The update check runs on a worker thread once Load has done its own queries.
         BackgroundWorker1.RunWorkerAsync()
     End Sub
 
@@ -402,6 +401,8 @@ Partial Public Class frmAssettoMain
             ' SQL string literal.
             EXECUTE_SQL("insert into result (driver) values ('" & Replace(createDataReader.Item("driver").ToString(), "'", "''") & "')")
         Loop
+        createDataReader.Close()
+        conn.Close()
 
     End Sub
 
@@ -435,6 +436,8 @@ Partial Public Class frmAssettoMain
         Do While createDataReader.Read()
             CALCULATE_RESULTS(createDataReader.Item("driver"))
         Loop
+        createDataReader.Close()
+        conn.Close()
 
     End Sub
 

@@ -45,7 +45,7 @@ Partial Public Class frmAssettoMain
             If sUNF_ERROR = vbYes Then
                 ' Keeps only the last start. Example: lap-1 rows at ids 12 and 40 mean every row
                 ' of this driver with id below 40 is deleted.
-                READ_SQL("select MAX(id) as ERGEBNIS from Racelog  where driver = '" & SqlText(DRIVER) & "' and lapnumber = '1'")
+                READ_SQL("select MAX(id) as ERGEBNIS from Racelog  where driver = '" & SqlText(DRIVER) & "' and lapnumber = 1")
 
                 EXECUTE_SQL("delete from Racelog where driver = '" & SqlText(DRIVER) & "' and id < " & ERGEBNIS)
             Else
@@ -110,13 +110,12 @@ Partial Public Class frmAssettoMain
                         READ_SQL("select zeit as ergebnis from racelog where driver = '" & SqlText(DRIVER) & "' and lapnumber = " & i)
                         Dim FIRST_LAP As String = ERGEBNIS
                         ' The rebuilt lap time is the clock gap between laps i and i+2 minus the
-                        ' stored laptimesec of lap i+2. Hours are dropped, so only minutes and
-                        ' seconds count. Example: lap i logged at 20:01:30 and lap i+2 at 20:04:40
-                        ' gives 190 s; minus 95 s gives 95 s.
+                        ' stored laptimesec of lap i+2. Example: lap i logged at 20:59:30 and lap
+                        ' i+2 at 21:02:40 gives 190 s; minus 95 s gives 95 s.
                         Dim ErstDatum As DateTime = Convert.ToDateTime(SECOND_LAP)
-                        Dim ErstZeit As New TimeSpan(0, ErstDatum.Minute, ErstDatum.Second)
+                        Dim ErstZeit As New TimeSpan(ErstDatum.Hour, ErstDatum.Minute, ErstDatum.Second)
                         Dim ZweiteDatum As DateTime = Convert.ToDateTime(FIRST_LAP)
-                        Dim ZweiteZeit As New TimeSpan(0, ZweiteDatum.Minute, ZweiteDatum.Second)
+                        Dim ZweiteZeit As New TimeSpan(ZweiteDatum.Hour, ZweiteDatum.Minute, ZweiteDatum.Second)
                         If chkAutomatisch.Checked = False Then
                             MessageBox.Show(ErstZeit.TotalSeconds & " - " & ZweiteZeit.TotalSeconds & " = " & (ErstZeit.TotalSeconds - ZweiteZeit.TotalSeconds))
                         End If

@@ -127,6 +127,8 @@ Partial Public Class frmAssettoMain
             End If
 
         End While
+        OLELESER1.Close()
+        OLEVerbindung.Close()
 
         ' In automatic mode no blocking message box is shown; the notice is appended to INCIDENTS
         ' instead.

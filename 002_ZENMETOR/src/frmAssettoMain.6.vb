@@ -27,14 +27,14 @@ Partial Public Class frmAssettoMain
         reader2 = objcmd2.ExecuteReader()
         buffer = ""
         Do While reader2.Read = True
-            ' Looks for the driver's lowest id after the threshold, which is their first row once
-            ' lap 1 is gone. The quote is doubled only in the SQL. The prompt and log text show
+            ' Looks for the driver's lowest id on this server after the threshold, which is their
+            ' first row once lap 1 is gone. The quote is doubled only in the SQL. The prompt and log text show
             ' the name as stored.
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID1)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '1' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID1)
             If chkAutomatisch.Checked = False Then
                 ' The prompt shows the exact statement that will run, so the user confirms the
                 ' real delete and not a summary of it.
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '1' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 ' 6 is the value of vbYes, so automatic mode takes the same delete path as a
                 ' confirmed Yes.
@@ -43,12 +43,12 @@ Partial Public Class frmAssettoMain
 
             If antwort = vbYes Then
                 ' Uses id > ERGEBNIS, so the row holding the lowest id is kept and every later row
-                ' of that driver is deleted. Example: with ID1 = 100 and rows 105, 112 and 120,
+                ' of that driver on this server is deleted. Example: with ID1 = 100 and rows 105, 112 and 120,
                 ' ERGEBNIS is 105, so 112 and 120 are deleted and 105 stays.
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '1' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
                 ' Records only the deletes that were executed. A row answered No never appears in
                 ' the summary or in INCIDENTS.
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                buffer = buffer & "delete from racelog  where serveralias = '1' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 
@@ -77,16 +77,16 @@ Partial Public Class frmAssettoMain
         ' Cleared for each server, so each summary lists only that server's deletions.
         buffer = ""
         Do While reader2.Read = True
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID2)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '2' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID2)
             If chkAutomatisch.Checked = False Then
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '2' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 antwort = 6
             End If
 
             If antwort = vbYes Then
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '2' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                buffer = buffer & "delete from racelog  where serveralias = '2' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 
@@ -109,16 +109,16 @@ Partial Public Class frmAssettoMain
         reader2 = objcmd2.ExecuteReader()
         buffer = ""
         Do While reader2.Read = True
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID3)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '3' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID3)
             If chkAutomatisch.Checked = False Then
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '3' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 antwort = 6
             End If
 
             If antwort = vbYes Then
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '3' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                buffer = buffer & "delete from racelog  where serveralias = '3' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 
@@ -140,16 +140,16 @@ Partial Public Class frmAssettoMain
         reader2 = objcmd2.ExecuteReader()
         buffer = ""
         Do While reader2.Read = True
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID4)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '4' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID4)
             If chkAutomatisch.Checked = False Then
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '4' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 antwort = 6
             End If
 
             If antwort = vbYes Then
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '4' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                buffer = buffer & "delete from racelog  where serveralias = '4' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 
@@ -171,16 +171,16 @@ Partial Public Class frmAssettoMain
         reader2 = objcmd2.ExecuteReader()
         buffer = ""
         Do While reader2.Read = True
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID5)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '5' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID5)
             If chkAutomatisch.Checked = False Then
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '5' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 antwort = 6
             End If
 
             If antwort = vbYes Then
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '5' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                buffer = buffer & "delete from racelog  where serveralias = '5' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 
@@ -202,16 +202,16 @@ Partial Public Class frmAssettoMain
         reader2 = objcmd2.ExecuteReader()
         buffer = ""
         Do While reader2.Read = True
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID6)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '6' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID6)
             If chkAutomatisch.Checked = False Then
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '6' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 antwort = 6
             End If
 
             If antwort = vbYes Then
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '6' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                buffer = buffer & "delete from racelog  where serveralias = '6' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 
@@ -233,16 +233,16 @@ Partial Public Class frmAssettoMain
         reader2 = objcmd2.ExecuteReader()
         buffer = ""
         Do While reader2.Read = True
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID7)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '7' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID7)
             If chkAutomatisch.Checked = False Then
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '7' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 antwort = 6
             End If
 
             If antwort = vbYes Then
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '7' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                buffer = buffer & "delete from racelog  where serveralias = '7' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 
@@ -264,16 +264,16 @@ Partial Public Class frmAssettoMain
         reader2 = objcmd2.ExecuteReader()
         buffer = ""
         Do While reader2.Read = True
-            READ_SQL("select min(id) as ergebnis from racelog where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID8)
+            READ_SQL("select min(id) as ergebnis from racelog where serveralias = '8' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID8)
             If chkAutomatisch.Checked = False Then
-                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
+                antwort = MsgBox("Folgende Runde löschen? Fahrer ist öfter als 1x nach dem Sieger durch´s Ziel gefahren!" + Chr(13) + Chr(10) + "delete from racelog  where serveralias = '8' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS, MsgBoxStyle.YesNo, "Prüfen:")
             Else
                 antwort = 6
             End If
 
             If antwort = vbYes Then
-                Call EXECUTE_SQL("delete from racelog  where driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
-                buffer = buffer & "delete from racelog  where driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
+                Call EXECUTE_SQL("delete from racelog  where serveralias = '8' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
+                buffer = buffer & "delete from racelog  where serveralias = '8' and driver = '" & reader2("driver") & "' and id > " & ERGEBNIS & Chr(13) & Chr(10)
 
             End If
 

@@ -38,7 +38,7 @@ Partial Public Class frmAssettoMain
 
         Dim n As Integer = 0
 
-        Using fs As New FileStream(DATEI, FileMode.Open)
+        Using fs As New FileStream(DATEI, FileMode.Open, FileAccess.Read)
             Using sr As New StreamReader(fs)
                 While sr.EndOfStream = False
                     sr.ReadLine()
@@ -124,6 +124,7 @@ Partial Public Class frmAssettoMain
                             dr(dataItem.Name) = dataItem.Value.ToObject(paramType)
                         End If
                     Next
+                    tbl.Rows.Add(dr)
 
                     If sessiontype = "Training" Then
                         If chkTraining.Checked = True Then
@@ -243,6 +244,7 @@ Partial Public Class frmAssettoMain
             text2 = Replace(arr(7), "sessiontype:", "")
         Catch ex As Exception
             MsgBox(TEXT)
+            Exit Sub
         End Try
 
         Select Case text2
@@ -277,7 +279,7 @@ Partial Public Class frmAssettoMain
         text2 = Replace(arr(5), "lapnumber:", "")
         ZEILE = ZEILE & "'" & Replace(text2, "'", "''") & "', "
 
-        If TSLmaxlaps.Text < text2 Then
+        If Val(TSLmaxlaps.Text) < Val(text2) Then
             TSLmaxlaps.Text = text2
         End If
 

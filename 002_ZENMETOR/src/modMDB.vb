@@ -1,6 +1,8 @@
 Imports System.Data.OleDb
 Module modMDB
-    Public ERGEBNIS As String
+    ' Each thread has its own ERGEBNIS, so the update check on its worker thread and the form's
+    ' queries do not read each other's values.
+    <ThreadStatic> Public ERGEBNIS As String
 
     Public anzahl As Integer = 0
     Public ERR As Boolean = False
@@ -21,7 +23,7 @@ Module modMDB
             anzahl = anzahl + 1
             connection.Close()
         Catch ex
-
+            connection.Close()
             MsgBox(SQL)
             MessageBox.Show(ex.Message)
         End Try

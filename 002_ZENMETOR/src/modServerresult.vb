@@ -12,7 +12,7 @@ Module modServerresult
         x = x - h * 3600
         min = Int(x / 60)
         x = x - min * 60
-        s = x
+        s = Math.Round(x, 3)
         ss = s
         teil = ss.Split(",")
 

@@ -33,7 +33,7 @@ Module modVariablen
     ''' Seconds become a fraction of a day for FromOADate, e.g. 3725 gives 0.0431 and "01:02:05".
     ''' Only the time of day is formatted, so 86400 seconds or more wrap around.
     ''' </summary>
-    Public Function FormatSECONDS(ByVal nSeconds As Long, Optional ByVal sFormat As String = "hh:mm:ss") As String
+    Public Function FormatSECONDS(ByVal nSeconds As Long, Optional ByVal sFormat As String = "HH:mm:ss") As String
         Dim s As String
         s = Format(DateTime.FromOADate(nSeconds * (1 / 86400)), sFormat)
         Return s

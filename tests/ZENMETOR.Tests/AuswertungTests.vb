@@ -79,6 +79,14 @@ Public Class AuswertungTests
             Assert.Contains("mehr als 1 Strecke", incidents)
             Assert.Contains("Gustav hat das Rennen 2 x gestartet", incidents)
             Assert.Contains("Frieda: es fehlt runde 5", incidents)
+            ' Laps after the race end are cut per server: Dora's first row on server 1 stays, and
+            ' so do the rows of Dora and Carl on server 2.
+            For Each zeile In {"900, 'Dora', '2'", "901, 'Dora', '1'", "902, 'Dora', '1'", "904, 'Carl', '1'", "905, 'Carl', '2'"}
+                EXECUTE_SQL("insert into racelog (id, driver, serveralias, lapnumber) values (" & zeile & ", 11)")
+            Next
+            f.chkAutomatisch.Checked = True
+            Rufe(f, "CHECK4LAPS_AFTER_RACE_END")
+            Assert.Equal("900,901,905", Wert("select group_concat(id) as ergebnis from (select id from racelog where id >= 900 order by id)"))
         Finally
             Schliesse(f)
         End Try
@@ -162,7 +170,7 @@ Public Class AuswertungTests
             f.DGV.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("lapnumber").Value = 9).Selected = True
             Antworte("Yes", "OK")
             f.MarkiertenFahrernEinRundeHinzufügenToolStripMenuItem.PerformClick()
-            Assert.Equal("20:49:11", Wert("select zeit as ergebnis from racelog where driver = 'Carl' and lapnumber = 10"))
+            Assert.Equal("21:09:11", Wert("select zeit as ergebnis from racelog where driver = 'Carl' and lapnumber = 10"))
             Assert.Equal("01:55.400", Wert("select laptime as ergebnis from racelog where driver = 'Carl' and lapnumber = 10"))
         Finally
             Schliesse(f)

@@ -27,6 +27,23 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub Updater_Fehler_beim_Download_laesst_ZENMETOR_stehen()
+        Dim ordner = NeuerOrdner()
+        Dim programm = Path.Combine(Updates, "ZENMETOR.exe")
+        File.Move(programm, programm & ".weg")
+        StarteUpdater(ordner)
+        Try
+            Klicke("Update ausf")
+            ' Waits for the error box of the failed download; the program file is still the old one.
+            Klicke("Es ist ein Fehler")
+            Assert.Equal(New FileInfo(Path.Combine(TestOrdner, "ZENMETOR.exe")).Length, New FileInfo(Path.Combine(ordner, "ZENMETOR.exe")).Length)
+        Finally
+            File.Move(programm & ".weg", programm)
+            Beende(ordner)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Updater_Cancel_bietet_ZENMETOR_an_und_endet()
         Dim ordner = NeuerOrdner()
         Dim updater = StarteUpdater(ordner)
