@@ -28,8 +28,8 @@ Partial Public Class frmAssettoMain
         buffer = ""
         Do While reader2.Read = True
             ' Looks for the driver's lowest id on this server after the threshold, which is their
-            ' first row once lap 1 is gone. The quote is doubled only in the SQL. The prompt and log text show
-            ' the name as stored.
+            ' first row once lap 1 is gone. The quote is doubled only in the SQL. The prompt and
+            ' log text show the name as stored.
             READ_SQL("select min(id) as ergebnis from racelog where serveralias = '1' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ID1)
             If chkAutomatisch.Checked = False Then
                 ' The prompt shows the exact statement that will run, so the user confirms the
@@ -43,8 +43,8 @@ Partial Public Class frmAssettoMain
 
             If antwort = vbYes Then
                 ' Uses id > ERGEBNIS, so the row holding the lowest id is kept and every later row
-                ' of that driver on this server is deleted. Example: with ID1 = 100 and rows 105, 112 and 120,
-                ' ERGEBNIS is 105, so 112 and 120 are deleted and 105 stays.
+                ' of that driver on this server is deleted. Example: with ID1 = 100 and rows 105,
+                ' 112 and 120, ERGEBNIS is 105, so 112 and 120 are deleted and 105 stays.
                 Call EXECUTE_SQL("delete from racelog  where serveralias = '1' and driver = '" & Replace(reader2("driver").ToString(), "'", "''") & "' and id > " & ERGEBNIS)
                 ' Records only the deletes that were executed. A row answered No never appears in
                 ' the summary or in INCIDENTS.
