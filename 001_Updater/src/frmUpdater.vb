@@ -35,12 +35,16 @@ Public Class frmUpdater
             Application.DoEvents()
             TSLabel1.Text = "Download gestartet"
             ' The asynchronous download reports its progress to httpclient_DownloadProgressChanged;
-            ' its error is raised here as the synchronous one was. It goes to ZENMETOR.exe.neu, and
-            ' only a complete download replaces the installed program.
+            ' once it has completed, its error is raised here as the synchronous one was. It goes to
+            ' ZENMETOR.exe.neu, and only a complete download replaces the installed program.
             Dim fehler As Exception = Nothing
-            AddHandler httpclient.DownloadFileCompleted, Sub(s, ev) fehler = ev.Error
+            Dim fertig As Boolean = False
+            AddHandler httpclient.DownloadFileCompleted, Sub(s, ev)
+                                                             fehler = ev.Error
+                                                             fertig = True
+                                                         End Sub
             httpclient.DownloadFileAsync(New Uri(http_grep), PZP & ".neu")
-            Do While httpclient.IsBusy
+            Do Until fertig
                 Application.DoEvents()
             Loop
             If fehler IsNot Nothing Then Throw fehler
