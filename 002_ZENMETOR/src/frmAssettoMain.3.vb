@@ -21,6 +21,9 @@ Partial Public Class frmAssettoMain
 
         LinkLabel1.Text = sServer
 
+        ' The update check runs on a worker thread while the rest of Load continues, so its
+        ' message boxes can appear at any point during start-up.
+        BackgroundWorker1.RunWorkerAsync()
 
 
         SET_TOOLTIPS()
@@ -80,9 +83,6 @@ Partial Public Class frmAssettoMain
         txtdatumvon.Text = Now.ToString("yyyyMMdd")
         txtdatumbis.Text = txtdatumvon.Text
         Me.Cursor = Cursors.Arrow
-
-        ' The update check runs on a worker thread once Load has done its own queries.
-        BackgroundWorker1.RunWorkerAsync()
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork
