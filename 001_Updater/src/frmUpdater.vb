@@ -37,6 +37,10 @@ Public Class frmUpdater
             ' The asynchronous download reports its progress to httpclient_DownloadProgressChanged;
             ' once it has completed, its error is raised here as the synchronous one was. It goes to
             ' ZENMETOR.exe.neu, and only a complete download replaces the installed program.
+            ' ProgressBar1 starts hidden, and both it and Label1 lie under txtChangeLog: they are shown first.
+            ProgressBar1.Visible = True
+            ProgressBar1.BringToFront()
+            Label1.BringToFront()
             Dim fehler As Exception = Nothing
             Dim fertig As Boolean = False
             AddHandler httpclient.DownloadFileCompleted, Sub(s, ev)
