@@ -5,13 +5,13 @@ Public Class frmUpdater
     Private WithEvents httpclient As System.Net.WebClient
     Private VERSION_UPDATER As Integer = 4 ' aktuelle Updateversion - für jedes Updaten hochzählen! 
 
-    Private IZV As String = "http://www.updates.example/events/Updates/Version.txt"
+    Private VERSION_URL As String = "http://www.updates.example/events/Updates/Version.txt"
     Private CHANGELOG As String = "http://www.updates.example/events/Updates/ChangeLog.txt"
 
-    Private IZP As String = "http://www.updates.example/events/Updates/ZENMETOR.exe"
+    Private PROGRAMM_URL As String = "http://www.updates.example/events/Updates/ZENMETOR.exe"
 
-    Private CLL As String = Application.StartupPath & "\ChangeLog.txt"
-    Private PZP As String = Application.StartupPath & "\ZENMETOR.exe"
+    Private CHANGELOG_DATEI As String = Application.StartupPath & "\ChangeLog.txt"
+    Private PROGRAMM_DATEI As String = Application.StartupPath & "\ZENMETOR.exe"
 
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -31,7 +31,6 @@ Public Class frmUpdater
         Try
             If httpclient IsNot Nothing Then httpclient.Dispose()
             httpclient = New System.Net.WebClient()
-            Dim http_grep As String = IZP
             Application.DoEvents()
             TSLabel1.Text = "Download gestartet"
             ' The asynchronous download reports its progress to httpclient_DownloadProgressChanged;
@@ -47,13 +46,13 @@ Public Class frmUpdater
                                                              fehler = ev.Error
                                                              fertig = True
                                                          End Sub
-            httpclient.DownloadFileAsync(New Uri(http_grep), PZP & ".neu")
+            httpclient.DownloadFileAsync(New Uri(PROGRAMM_URL), PROGRAMM_DATEI & ".neu")
             Do Until fertig
                 Application.DoEvents()
             Loop
             If fehler IsNot Nothing Then Throw fehler
-            IO.File.Copy(PZP & ".neu", PZP, True)
-            IO.File.Delete(PZP & ".neu")
+            IO.File.Copy(PROGRAMM_DATEI & ".neu", PROGRAMM_DATEI, True)
+            IO.File.Delete(PROGRAMM_DATEI & ".neu")
             Application.DoEvents()
 
         Catch ex As Exception
@@ -99,10 +98,9 @@ Public Class frmUpdater
 
         Try
             httpclient = New System.Net.WebClient()
-            Dim http_grep_CL As String = CHANGELOG
             Application.DoEvents()
             TSLabel1.Text = "Download ChangeLog gestartet"
-            httpclient.DownloadFile(New Uri(http_grep_CL), CLL)
+            httpclient.DownloadFile(New Uri(CHANGELOG), CHANGELOG_DATEI)
             Application.DoEvents()
 
         Catch ex As Exception
