@@ -242,7 +242,7 @@ Partial Public Class frmAssettoMain
         ' DocumentText is read right after LoadURL, so the page must be loaded by the time LoadURL
         ' returns.
         LoadURL(txtaddressstring.Text)
-        WEB.Text = WebBrowser1.DocumentText.ToString()
+        WEB.Text = WebBrowser1.DocumentText
 
         LESEN_HTML()
         If chkAutomatisch.Checked = False Then System.Diagnostics.Process.Start(txtaddressstring.Text)

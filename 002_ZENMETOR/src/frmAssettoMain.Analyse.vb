@@ -164,7 +164,6 @@ Partial Public Class frmAssettoMain
             LOGDATEI = "kein Logfile gewählt"
 
         End If
-        Dim yyy As New Newtonsoft.Json.JsonTextReader(New System.IO.StringReader("jhgjg"))
 
         TSLogLesen.ToolTipText = "Logdatei lesen: entweder die erstellte tmp.txt, oder die über 'Logdatei öffnen' ausgesuchte Datei!" & vbNewLine & _
                                  "Aktuell gewähltes Log: " & LOGDATEI
@@ -593,7 +592,7 @@ Partial Public Class frmAssettoMain
         Dim fahrer As String
         Dim counter As Integer = -1
 
-        Dim BBBB, I, X As Integer
+        Dim SPALTE, I, X As Integer
         Dim ZEITCOUNTER As Double
         Dim ZEITSUMME As String
 
@@ -630,9 +629,9 @@ Partial Public Class frmAssettoMain
                             ' -------------------------------------------------------------------------------------------------------------------------------------------------------------
                             ' GRAPH EINTRAGEN: DIFFERENZ
                             ' -------------------------------------------------------------------------------------------------------------------------------------------------------------
-                            For BBBB = 2 To Y - 2 Step 3
+                            For SPALTE = 2 To Y - 2 Step 3
 
-                                ZEITSUMME = Replace(DGVGaps.Rows(X).Cells(BBBB + 1).Value, "+ ", "", 1, -1)
+                                ZEITSUMME = Replace(DGVGaps.Rows(X).Cells(SPALTE + 1).Value, "+ ", "", 1, -1)
                                 ' The addition below turns the text into a Double using the
                                 ' current culture. The dot is swapped for a comma first, so this
                                 ' only parses correctly where the comma is the decimal separator.

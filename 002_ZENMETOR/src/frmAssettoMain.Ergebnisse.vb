@@ -137,7 +137,6 @@ Partial Public Class frmAssettoMain
                         conn.ConnectionString = sConn
                         cmd.Connection = conn
                         conn.Open()
-                        Dim dummy As Integer = 0
                         ' Only the first row of this driver is read, to copy datum, trackname,
                         ' model, skin and serveralias into the inserted lap.
                         cmd.CommandText = "SELECT * from racelog where driver = ?"
@@ -295,38 +294,38 @@ Partial Public Class frmAssettoMain
 
 
         conn.Open()
-        Dim dummy As Integer = 0
+        Dim PLATZ As Integer = 0
         ' Position means more counted laps first, then the lower gross time. Ties get consecutive
         ' positions in reader order.
         cmd.CommandText = "SELECT DRIVER, lapscalc, racetimebrutto FROM result order by lapscalc desc, racetimebrutto asc"
         Dim DataReader As OleDbDataReader = cmd.ExecuteReader
         Do While DataReader.Read
-            dummy = dummy + 1
+            PLATZ = PLATZ + 1
             ' The update matches on DRIVER, so driver names must be unique in result.
-            EXECUTE_SQL("UPDATE result set pos = " & dummy & _
+            EXECUTE_SQL("UPDATE result set pos = " & PLATZ & _
                         " where DRIVER = '" & SqlText(DataReader("DRIVER")) & "'")
         Loop
         conn.Close()
 
         conn.Open()
-        dummy = 0
+        PLATZ = 0
         ' FASTESTLAP is ordered as text, which needs every time in the same width.
         cmd.CommandText = "SELECT DRIVER, FASTESTLAP FROM result order by FASTESTLAP asc"
         DataReader = cmd.ExecuteReader
         Do While DataReader.Read
-            dummy = dummy + 1
-            EXECUTE_SQL("UPDATE result set fastestlappos = " & dummy & _
+            PLATZ = PLATZ + 1
+            EXECUTE_SQL("UPDATE result set fastestlappos = " & PLATZ & _
                         " where DRIVER = '" & SqlText(DataReader("DRIVER")) & "'")
         Loop
         conn.Close()
 
         conn.Open()
-        dummy = 0
+        PLATZ = 0
         cmd.CommandText = "SELECT DRIVER, fastestqualy FROM result order by fastestqualy asc"
         DataReader = cmd.ExecuteReader
         Do While DataReader.Read
-            dummy = dummy + 1
-            EXECUTE_SQL("UPDATE result set qualylappos = " & dummy & _
+            PLATZ = PLATZ + 1
+            EXECUTE_SQL("UPDATE result set qualylappos = " & PLATZ & _
                         " where DRIVER = '" & SqlText(DataReader("DRIVER")) & "'")
         Loop
         conn.Close()
@@ -335,12 +334,12 @@ Partial Public Class frmAssettoMain
         ' Only servers 1 to 8 get a per-server qualifying position.
         For i = 1 To 8
             conn.Open()
-            dummy = 0
+            PLATZ = 0
             cmd.CommandText = "SELECT DRIVER, fastestqualy, server FROM result where server = " & i & " order by fastestqualy asc"
             DataReader = cmd.ExecuteReader
             Do While DataReader.Read
-                dummy = dummy + 1
-                EXECUTE_SQL("UPDATE result set qposserver = " & dummy & _
+                PLATZ = PLATZ + 1
+                EXECUTE_SQL("UPDATE result set qposserver = " & PLATZ & _
                             " where DRIVER = '" & SqlText(DataReader("DRIVER")) & "'")
             Loop
             conn.Close()
@@ -348,7 +347,7 @@ Partial Public Class frmAssettoMain
         READ_SQL("select max(laps) as ergebnis from result")
 
         conn.Open()
-        dummy = 0
+        PLATZ = 0
         cmd.CommandText = "SELECT driver, laps, laptimecalc FROM result"
         DataReader = cmd.ExecuteReader
         Do While DataReader.Read

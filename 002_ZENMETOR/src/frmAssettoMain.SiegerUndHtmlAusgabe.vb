@@ -590,7 +590,7 @@ Partial Public Class frmAssettoMain
 
         Next
 
-        Dim MAXQUQY As Integer
+        Dim MAXQUALYLAPS As Integer
 
         If SRVhtml = "0" Then 'Standard
             READ_SQL("select max(lapnumber) as ergebnis from qualylog")
@@ -598,9 +598,9 @@ Partial Public Class frmAssettoMain
             READ_SQL("select max(lapnumber) as ergebnis from qualylog where serveralias = '" & SRVhtml & "'")
         End If
         ' The qualifying row count is the highest lap number logged, not the number of drivers.
-        MAXQUQY = ERGEBNIS
+        MAXQUALYLAPS = ERGEBNIS
 
-        For R As Integer = 1 To MAXQUQY
+        For R As Integer = 1 To MAXQUALYLAPS
 
             L = DGVQualification.Rows.Add
 
