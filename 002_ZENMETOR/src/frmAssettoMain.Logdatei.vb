@@ -115,8 +115,6 @@ Partial Public Class frmAssettoMain
 
         OLELESER1 = sqlcmd.ExecuteReader
 
-        Dim WAS As String = ""
-
         While OLELESER1.Read
             TEXT1 = TEXT1 & OLELESER1.Item("trackname") & ": " & OLELESER1.Item("anzahl") & " Runden im Log" & vbNewLine
 
